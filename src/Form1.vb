@@ -553,7 +553,7 @@ Public Class Form1
         Dim executable As String = System.Reflection.Assembly.GetExecutingAssembly.Location
         HomeInfo = New IO.DirectoryInfo(IO.Path.GetDirectoryName(executable))
         ' Logic state images are looked up in an "Images" folder beside the executable.
-        ImageDirectory = New IO.DirectoryInfo(IO.Path.GetDirectoryName(executable) & "\Images")
+        ImageDirectory = New IO.DirectoryInfo(IO.Path.Combine(IO.Path.GetDirectoryName(executable), "Images"))
         ImageDictionary = New Dictionary(Of Integer, Image)
 
         switchPointDict = New Dictionary(Of Integer, Point)
@@ -1033,7 +1033,7 @@ Public Class Form1
                     Dim allFilesFound As Boolean = True
                     For Each keyStr In VectorFile.logicStateImages.Keys
                         ifilename = VectorFile.logicStateImages(keyStr)
-                        fi = New FileInfo(ImageDirectory.ToString & "\" & ifilename)
+                        fi = New FileInfo(IO.Path.Combine(ImageDirectory.ToString, ifilename))
                         If Not fi.Exists Then
                             ImageDictionary.Add(keyStr, My.Resources.ImageNotAvailable)
                         Else
