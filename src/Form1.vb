@@ -1525,8 +1525,8 @@ Public Class Form1
     ''' <summary>
     ''' Blocks the calling thread for the given number of milliseconds.
     ''' </summary>
-    <DllImport("kernel32.dll", EntryPoint:="Sleep", ExactSpelling:=True, CharSet:=CharSet.Ansi, SetLastError:=True)>
     Public Shared Function Sleep(ByVal lngMilliseconds As Integer) As Integer
+        Threading.Thread.Sleep(lngMilliseconds)
     End Function
 
     ''' <summary>
