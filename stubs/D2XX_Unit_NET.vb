@@ -33,29 +33,32 @@ Public Class D2XX_Unit_NET
     Private Declare Function FT_Write Lib "FTD2XX.DLL" (ByVal ftHandle As Integer, ByVal lpBuffer As Byte(), ByVal dwBytesToWrite As Integer, ByRef lpdwBytesWritten As Integer) As Integer
 
     Public Function Set_USB_Device_Timeouts(ByVal ReadTimeout As Integer, ByVal WriteTimeout As Integer) As Boolean
-        FT_Status = FT_SetTimeouts(FT_Handle, ReadTimeout, WriteTimeout)
-        Return FT_Status = 0
+        Return Succeeded(FT_SetTimeouts(FT_Handle, ReadTimeout, WriteTimeout))
     End Function
 
     Public Function Set_USB_Device_Latency_Timer() As Boolean
-        FT_Status = FT_SetLatencyTimer(FT_Handle, FT_Latency)
-        Return FT_Status = 0
+        Return Succeeded(FT_SetLatencyTimer(FT_Handle, FT_Latency))
     End Function
 
     Public Function Set_USB_Device_Bit_Mode(ByVal Mask As Byte, ByVal Mode As Byte) As Boolean
-        FT_Status = FT_SetBitMode(FT_Handle, Mask, Mode)
-        Return FT_Status = 0
+        Return Succeeded(FT_SetBitMode(FT_Handle, Mask, Mode))
     End Function
 
     Public Function Set_USB_Device_Baud_Rate() As Boolean
-        FT_Status = FT_SetBaudRate(FT_Handle, FT_Current_Baud)
-        Return FT_Status = 0
+        Return Succeeded(FT_SetBaudRate(FT_Handle, FT_Current_Baud))
     End Function
 
     Public Function Write_Data_Bytes(ByVal BytesToWrite As Integer) As Boolean
         Dim written As Integer
-        FT_Status = FT_Write(FT_Handle, FT_Out_Buffer, BytesToWrite, written)
-        Return FT_Status = 0
+        Return Succeeded(FT_Write(FT_Handle, FT_Out_Buffer, BytesToWrite, written))
+    End Function
+
+    ''' <summary>
+    ''' Keeps the status in FT_Status; True when it is 0 (FT_OK).
+    ''' </summary>
+    Private Function Succeeded(ByVal status As Integer) As Boolean
+        FT_Status = status
+        Return status = 0
     End Function
 
     ''' <summary>
