@@ -424,24 +424,25 @@ Public Class Form1
         For i As Integer = 1 To NUM_RF_PORTS
             ' Port i on device 2 is drawn closed when the radio button for logicStateConversion(i)
             ' is checked, because device 2 runs in the opposite logic state. A missing entry shows
-            ' a message and keeps dev2State from the previous port.
+            ' a message and the port is drawn open.
             If VectorFile.logicStateConversion.ContainsKey(i) Then
                 dev2State = VectorFile.logicStateConversion(i)
             Else
                 MessageBox.Show("Vector File does not contain the vector translation for RF Port " & i.ToString, "Unable to complete graphic generation")
+                dev2State = 0
             End If
             SnBrush = New SolidBrush(Color.Black)
             SwBrush = New SolidBrush(Color.White)
             'This will depend on function rotate image
             g.DrawString(switchLabel & i.ToString, f, Brushes.Black, textPointDict(i))
             If i <= Math.Ceiling(NUM_RF_PORTS / 2) Then
-                If radioButtonsList(dev2State - 1).Checked Then
+                If dev2State > 0 AndAlso radioButtonsList(dev2State - 1).Checked Then
                     g.DrawImage(closedHorLeftSwBM, switchPointDict(i))
                 Else
                     g.DrawImage(openHorLeftSwBM, switchPointDict(i))
                 End If
             Else
-                If radioButtonsList(dev2State - 1).Checked Then
+                If dev2State > 0 AndAlso radioButtonsList(dev2State - 1).Checked Then
                     g.DrawImage(closedHorSwBM, switchPointDict(i))
                 Else
                     g.DrawImage(openHorSwBM, switchPointDict(i))
@@ -1096,6 +1097,7 @@ Public Class Form1
                 YdistBetPorts = 25
                 YOffset = 25
             Else
+                YBaseLoc = 42
                 YdistBetPorts = 32
                 YOffset = 35
             End If
@@ -1138,7 +1140,7 @@ Public Class Form1
                 ' Saves the chosen part for the current user so ScanFiles can reselect it next
                 ' start. Registry errors are ignored.
                 If My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Peregrine Semiconductor Corp\Switch Evaluation Software\UserInterface", "PartNumber", Nothing) Is Nothing Then
-                    My.Computer.Registry.CurrentUser.CreateSubKey("HKEY_CURRENT_USER\Software\Peregrine Semiconductor Corp\Switch Evaluation Software\UserInterface")
+                    My.Computer.Registry.CurrentUser.CreateSubKey("Software\Peregrine Semiconductor Corp\Switch Evaluation Software\UserInterface").Close()
                 End If
                 My.Computer.Registry.SetValue("HKEY_CURRENT_USER\Software\Peregrine Semiconductor Corp\Switch Evaluation Software\UserInterface", "PartNumber", ss)
             Catch ex As Exception

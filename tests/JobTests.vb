@@ -40,6 +40,7 @@ Public Class JobTests
     <Fact>
     Public Sub J2_ChoosingAPartSetsUpTheScreenAndWritesItsDefault()
         Part("SPDT-TEST", Spdt)
+        Part("SP16T-TEST", Spdt.Replace("RF Ports: 2", "RF Ports: 16"))
         Run(Sub()
                 Dim f = Start()
                 Choose(f, "SP4T-EXAMPLE")
@@ -54,6 +55,9 @@ Public Class JobTests
                 Assert.Equal("RF2", f.rbTx2.Text)
                 Assert.Equal("1", f.tbV1.Text)
                 Assert.Equal({"FT000001 05"}, Log())
+                Choose(f, "SP16T-TEST")
+                Assert.True(f.rbTx16.Visible)
+                Assert.Equal(f.switchPointDict(1).Y + 10, f.textPointDict(1).Y)
                 Quit(f)
             End Sub)
     End Sub

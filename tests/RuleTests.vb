@@ -139,7 +139,7 @@ Public Class RuleTests
     <Fact>
     Public Sub TwoDevices_UnmappedPortWritesNothingAndOnlyLogicStatePartsGetTheTab()
         Boards("FTA", "FTB")
-        Part("NOMAP-TEST", Example.Replace("//#M:2/3", ""))
+        Part("NOMAP-TEST", Example.Replace("//#M:1/4", "").Replace("//#M:2/3", ""))
         Part("SPDT-TEST", JobTests.Spdt)
         Run(Sub()
                 Dim f = Start()
