@@ -178,7 +178,7 @@ Public Class ParallelDongleClass
             ' function returns False.
             For i = 0 To 50
                 ' Open FTDI Device, leave open
-                status = OpenFTDI(_serialNumber, "")
+                status = OpenFTDI(desiredSerialNumber, "")
                 ' Any status that does not begin with FAILURE counts as success. Case and
                 ' surrounding spaces are ignored.
                 If Not status.Trim().ToUpper.StartsWith("FAILURE") Then
@@ -217,7 +217,7 @@ Public Class ParallelDongleClass
             ' writeVector opens the port with this serial number on later calls.
             _serialNumber = desiredSerialNumber
         End If
-        Return (True)
+        Return (USBConnect)
     End Function
 
     ''' <summary>
@@ -317,6 +317,7 @@ Public Class ParallelDongleClass
                 FT_Out_Buffer(I) = BitStream(I)
             Next
             BytesWritten = Write_Data_Bytes(Size)
+            If Not BytesWritten Then Return (False)
 
             ' The status is polled up to 11 times with 50 ms sleeps, so the wait lasts at most
             ' about 550 ms. True is returned as soon as the status is 0 and the transmit queue is

@@ -75,21 +75,28 @@ Public Class RuleTests
         Assert.True(held.writeVector({1, 2}, 2))
         Assert.True(held.writeVector({3}, 1))
         Assert.True(held.USBportOpen)
+        Assert.True(held.openUsbPort(serials(0)))
+        Assert.True(held.OutputVector({5}, 1))
         held.LeavePortOpen = False
         held.closeUsbPort()
         Assert.False(held.USBportOpen)
         Dim once As New ParallelDongleClass(serials(0))
         Assert.True(once.writeVector({4}, 1))
         Assert.False(once.USBportOpen)
-        Assert.Equal({"FTB 01 02", "FTB 03", "FTA 04"}, Log())
+        Environment.SetEnvironmentVariable("FTD2XX_LOG", ProgramDir)
+        Assert.False(once.writeVector({6}, 1))
+        Assert.Equal({"FTB 01 02", "FTB 03", "FTA 05", "FTA 04"}, Log())
     End Sub
 
     <Fact>
     Public Sub Ftdi_UnknownSerialNumberIsNotReadyAndWritesNothing()
-        Dim unknown As New ParallelDongleClass("NOPE")
-        Assert.False(unknown.USBReady)
-        Assert.False(unknown.writeVector({1}, 1))
-        Assert.Empty(Log())
+        Run(Sub()
+                Dim unknown As New ParallelDongleClass("NOPE")
+                Assert.False(unknown.USBReady)
+                Assert.False(unknown.writeVector({1}, 1))
+                Assert.Equal({"Unable to open USB Device"}, Messages)
+                Assert.Empty(Log())
+            End Sub)
     End Sub
 
     <Fact>
