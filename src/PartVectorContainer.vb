@@ -163,8 +163,8 @@ Friend Class PartVectorContainer
     End Structure
 
     Public Function LoadTestVectorV3(ByVal FileName As String) As Boolean
+        Dim freader As System.IO.TextReader = Nothing
         Try
-            Dim freader As System.IO.TextReader
             Dim i As Integer
             Dim Line As String
             Dim _str As String
@@ -195,6 +195,7 @@ Friend Class PartVectorContainer
 
                     'Parse to determine bitorder
                     retVal = parseBitOrder(Line)
+                    If Not retVal Then Throw New Exception("Unable to parse the pin layout")
                 End If
 
                 If (Microsoft.VisualBasic.Left(Line, 4) = "//#P") Then
@@ -271,14 +272,15 @@ Friend Class PartVectorContainer
             Return True
         Catch ex As Exception
             ' Fields filled before the failure keep their values. The caller sees only False.
+            If freader IsNot Nothing Then freader.Close()
             MsgBox("Unable to process Test Vector file. Possibly malformed or wrong file version.")
             Return False
         End Try
     End Function
 
     Public Function LoadTestVectorV4(ByVal FileName As String, Optional ByVal logicStateConversionDict As Dictionary(Of Integer, Integer) = Nothing) As Boolean
+        Dim freader As System.IO.TextReader = Nothing
         Try
-            Dim freader As System.IO.TextReader
             Dim i As Integer
             Dim Line As String
             Dim _str As String
@@ -309,7 +311,7 @@ Friend Class PartVectorContainer
 
                 'Metadata parser, should handle comments
                 If (Line.ToUpper().TrimStart().StartsWith("//#V")) Then
-                    _Version = Line.Substring(Line.IndexOf("//#V") + 4, Line.Length - 4).Trim()
+                    _Version = Line.TrimStart().Substring(4).Trim()
                 ElseIf (Microsoft.VisualBasic.Left(Line, 4) = "//#C") Then
                     _Protocol = Line.Substring(Line.IndexOf("//#C") + 4, Line.Length - 4).Trim()
                 ElseIf (Microsoft.VisualBasic.Left(Line, 4) = "//#D") Then
@@ -319,7 +321,7 @@ Friend Class PartVectorContainer
                     ' Several //#L lines join into one CRLF-separated list. The same text is also
                     ' added to the description.
                     _LookupTableEnabled = True
-                    _LookupTableFilename = _LookupTableFilename & Microsoft.VisualBasic.Right(Line, Len(Line) - 4) & vbCrLf
+                    _LookupTableFilename = _LookupTableFilename & vbCrLf & Microsoft.VisualBasic.Right(Line, Len(Line) - 4)
                     _LookupTableFilename = _LookupTableFilename.Trim()
                     _Description = (_Description & Microsoft.VisualBasic.Right(Line, Len(Line) - 4)) & vbCrLf
 
@@ -401,6 +403,7 @@ Friend Class PartVectorContainer
 
                     'Parse to determine bitorder
                     retVal = parseBitOrder(Line)
+                    If Not retVal Then Throw New Exception("Unable to parse the pin layout")
 
                 ElseIf (Microsoft.VisualBasic.Left(Line, 4) = "//#P") Then
                     strList = Microsoft.VisualBasic.Split(Microsoft.VisualBasic.Right(Line, Len(Line) - 4), ", ")
@@ -492,6 +495,7 @@ Friend Class PartVectorContainer
             freader.Close()
             Return True
         Catch ex As Exception
+            If freader IsNot Nothing Then freader.Close()
             MsgBox("Unable to process Test Vector file. Possibly malformed or wrong file version.")
             Return False
         End Try
@@ -614,7 +618,7 @@ Friend Class PartVectorContainer
                     Case Else
                         PIN_NAMES.Add(_str, colCounter)
                         PIN_ORDER.Add(clmnKey, _PINMAP("PIN_NONE"))
-                        PIN_VALS.Add("pin", _PINMAP("PIN_NONE"))
+                        PIN_VALS.Add(_str, _PINMAP("PIN_NONE"))
                 End Select
             Next _str
             Return True

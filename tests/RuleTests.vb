@@ -56,12 +56,17 @@ Public Class RuleTests
     End Sub
 
     <Fact>
-    Public Sub Parser_MalformedFileFailsWithAMessage()
+    Public Sub Parser_OnlyMalformedFilesFailWithAMessage()
         Run(Sub()
                 Dim v As PartVectorContainer = Nothing
                 Assert.False(Load(v, "MAIN_PAT #PLS0_ISO", "{", "*1*", "}", "MAIN_PAT #PLS0_ISO", "{", "*0*", "}"))
+                Assert.False(Load(v, "//#O VIO, SCL, VIO"))
+                Assert.True(Load(v, "  //#V 6", "//#O XYZ, ABC, SDA", "MAIN_PAT #P", "{", "*001*", "}"))
+                Assert.Equal("6", v.Version)
+                Assert.Equal(New Byte() {128}, v.PatternsParallel(0).OutBuffer)
                 Pump(100)
-                Assert.Equal({"Unable to process Test Vector file. Possibly malformed or wrong file version."}, Messages)
+                Dim malformed = "Unable to process Test Vector file. Possibly malformed or wrong file version."
+                Assert.Equal({malformed, malformed}, Messages)
             End Sub)
     End Sub
 
