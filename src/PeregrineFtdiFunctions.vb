@@ -97,7 +97,7 @@ Public Class PeregrineFtdiFunctions
 
     Public Overloads Function GetFTDISerialNumbersByModel(Optional ByVal defaultDescription As String = "FT232R USB UART") As String()
         Dim numDevices As Integer
-        Dim serialNumbers() As String = Nothing
+        Dim serialNumbers() As String = {}
         Dim sNr As String
         Dim sDes As String
         Dim i As Integer
@@ -111,8 +111,8 @@ Public Class PeregrineFtdiFunctions
             ' used.
             FT_Status = FT_GetNumberOfDevices(numDevices, vbNullChar, FT_LIST_NUMBER_ONLY)
             If ((FT_Status <> 0) Or (numDevices = 0)) Then
-                ' Returns Nothing, not an empty array, when the count fails, no adapter is
-                ' attached, or nothing matches.
+                ' Returns an empty array when the count fails, no adapter is attached, or
+                ' nothing matches.
                 Return serialNumbers
             End If
 
@@ -175,7 +175,7 @@ Public Class PeregrineFtdiFunctions
 
         Dim j As Integer
         Dim numDevices As Integer = 0
-        Dim dataString As String = ""
+        Dim dataString As String = "Unable to open USB Dongle"
         Dim reply As String
 
         Try
@@ -229,8 +229,8 @@ Public Class PeregrineFtdiFunctions
                     End If
                 End If
             Next
-            ' Only the no-interface branch writes dataString, so every other outcome gives the
-            ' connected message.
+            ' dataString is cleared only when an adapter was opened and answered, so every other
+            ' outcome gives the failure message.
             If dataString = "" Then
                 reply = "USB-SPI Interface Board #101-0653 connected."
             Else

@@ -98,6 +98,7 @@ Public Class RuleTests
         Run(Sub()
                 Dim unknown As New ParallelDongleClass("NOPE")
                 Assert.False(unknown.USBReady)
+                Assert.Equal("Unable to open USB Dongle", unknown.verifyUSBConnectivity("NOPE"))
                 Assert.False(unknown.writeVector({1}, 1))
                 Assert.Equal({"Unable to open USB Device"}, Messages)
                 Assert.Empty(Log())
