@@ -57,7 +57,7 @@ Public Class JobTests
                 Assert.Equal({"FT000001 05"}, Log())
                 Choose(f, "SP16T-TEST")
                 Assert.True(f.rbTx16.Visible)
-                Assert.Equal(f.switchPointDict(1).Y + 10, f.textPointDict(1).Y)
+                Assert.Equal(New PointF(22, 42), f.textPointDict(1))
                 Quit(f)
             End Sub)
     End Sub
