@@ -1,4 +1,3 @@
-Imports System.Runtime.InteropServices
 Imports Microsoft.Win32
 Imports System.IO
 
@@ -857,11 +856,11 @@ Public Class Form1
         Dim RectF1 As New RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height)
         Dim s As String = cmbPartSelection.GetItemText(cmbPartSelection.Items(e.Index))
         If (e.State And DrawItemState.Selected) = DrawItemState.Selected Then
-            e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(CType(CType(170, Byte), Integer), CType(CType(102, Byte), Integer), CType(CType(102, Byte), Integer), CType(CType(102, Byte), Integer))), RectF1)
+            e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(170, 102, 102, 102)), RectF1)
             e.Graphics.DrawString(s, e.Font, Brushes.White, e.Bounds)
         Else
             e.DrawBackground()
-            e.Graphics.DrawString(s, e.Font, New SolidBrush(Color.FromArgb(CType(CType(204, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))), e.Bounds)
+            e.Graphics.DrawString(s, e.Font, New SolidBrush(peregrineColorChoices.title), e.Bounds)
             e.DrawFocusRectangle()
         End If
     End Sub
@@ -870,11 +869,11 @@ Public Class Form1
         Dim RectF1 As New RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height)
         Dim s As String = cmbDongleSn.GetItemText(cmbDongleSn.Items(e.Index))
         If (e.State And DrawItemState.Selected) = DrawItemState.Selected Then
-            e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(CType(CType(170, Byte), Integer), CType(CType(102, Byte), Integer), CType(CType(102, Byte), Integer), CType(CType(102, Byte), Integer))), RectF1)
+            e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(170, 102, 102, 102)), RectF1)
             e.Graphics.DrawString(s, e.Font, Brushes.White, e.Bounds)
         Else
             e.DrawBackground()
-            e.Graphics.DrawString(s, e.Font, New SolidBrush(Color.FromArgb(CType(CType(204, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))), e.Bounds)
+            e.Graphics.DrawString(s, e.Font, New SolidBrush(peregrineColorChoices.title), e.Bounds)
             e.DrawFocusRectangle()
         End If
     End Sub
@@ -884,11 +883,11 @@ Public Class Form1
         Dim RectF1 As New RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height)
         Dim s As String = cmbDongle2Sn.GetItemText(cmbDongle2Sn.Items(e.Index))
         If (e.State And DrawItemState.Selected) = DrawItemState.Selected Then
-            e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(CType(CType(170, Byte), Integer), CType(CType(102, Byte), Integer), CType(CType(102, Byte), Integer), CType(CType(102, Byte), Integer))), RectF1)
+            e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(170, 102, 102, 102)), RectF1)
             e.Graphics.DrawString(s, e.Font, Brushes.White, e.Bounds)
         Else
             e.DrawBackground()
-            e.Graphics.DrawString(s, e.Font, New SolidBrush(Color.FromArgb(CType(CType(204, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))), e.Bounds)
+            e.Graphics.DrawString(s, e.Font, New SolidBrush(peregrineColorChoices.title), e.Bounds)
             e.DrawFocusRectangle()
         End If
     End Sub
@@ -898,11 +897,11 @@ Public Class Form1
         Dim RectF1 As New RectangleF(e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height)
         Dim s As String = cmbDongle1Sn.GetItemText(cmbDongle1Sn.Items(e.Index))
         If (e.State And DrawItemState.Selected) = DrawItemState.Selected Then
-            e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(CType(CType(170, Byte), Integer), CType(CType(102, Byte), Integer), CType(CType(102, Byte), Integer), CType(CType(102, Byte), Integer))), RectF1)
+            e.Graphics.FillRectangle(New SolidBrush(Color.FromArgb(170, 102, 102, 102)), RectF1)
             e.Graphics.DrawString(s, e.Font, Brushes.White, e.Bounds)
         Else
             e.DrawBackground()
-            e.Graphics.DrawString(s, e.Font, New SolidBrush(Color.FromArgb(CType(CType(204, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer))), e.Bounds)
+            e.Graphics.DrawString(s, e.Font, New SolidBrush(peregrineColorChoices.title), e.Bounds)
             e.DrawFocusRectangle()
         End If
     End Sub
@@ -1010,7 +1009,7 @@ Public Class Form1
             ' When the part is updated this sub should be called
             ' determine new Image to display
 
-            strFilename = VectorFilesAvail(cmbPartSelection.SelectedIndex).FullName.ToString
+            strFilename = VectorFilesAvail(cmbPartSelection.SelectedIndex).FullName
             ' Load the new vector file
             VectorFile = New PartVectorContainer(PINMAP)
 
@@ -1205,7 +1204,7 @@ Public Class Form1
             For Each desFile In VectorFilesAvail
                 ' Dropping 5 characters removes ".usb5", so "ABC.usb5" is listed as "ABC". Item
                 ' indexes match VectorFilesAvail, which the part change handler relies on.
-                cmbPartSelection.Items.Add(Strings.Left(desFile.Name.ToString, Len(desFile.Name.ToString) - 5))
+                cmbPartSelection.Items.Add(Strings.Left(desFile.Name, Len(desFile.Name) - 5))
             Next
 
             Try
@@ -1214,15 +1213,15 @@ Public Class Form1
                 registryVal = My.Computer.Registry.GetValue("HKEY_CURRENT_USER\Software\Peregrine Semiconductor Corp\Switch Evaluation Software\UserInterface", "PartNumber", Nothing).ToString
                 If (Not registryVal Is Nothing) And cmbPartSelection.Items.Contains(registryVal) Then
                     idx = cmbPartSelection.Items.IndexOf(registryVal)
-                    DefaultFile = VectorFilesAvail(idx).FullName.ToString
+                    DefaultFile = VectorFilesAvail(idx).FullName
                     cmbPartSelection.SelectedIndex = idx
                 Else
                     ' use the first device
-                    DefaultFile = VectorFilesAvail(0).FullName.ToString
+                    DefaultFile = VectorFilesAvail(0).FullName
                     cmbPartSelection.SelectedIndex = 0
                 End If
             Catch ex As Exception
-                DefaultFile = VectorFilesAvail(0).FullName.ToString
+                DefaultFile = VectorFilesAvail(0).FullName
                 cmbPartSelection.SelectedIndex = 0
             End Try
 
@@ -1507,16 +1506,16 @@ Public Class Form1
         If (TabControl1.SelectedIndex = e.Index) Then 'if selected index is equal to currently drawing index
             br = New SolidBrush(Color.White)
             g.FillRectangle(br, e.Bounds)
-            br = New SolidBrush(Color.FromArgb(CType(CType(102, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer)))
+            br = New SolidBrush(peregrineColorChoices.title2)
             g.DrawString(s, TabControl1.Font, br, r, sf)
         Else
             ' Unselected tabs get a mostly transparent fill (alpha 30). The fill is 2 px taller to
             ' cover the gap under the tab.
-            br = New SolidBrush(Color.FromArgb(CType(CType(30, Byte), Integer), CType(CType(204, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer)))
+            br = New SolidBrush(Color.FromArgb(30, 204, 0, 0))
             currTab = e.Bounds
             currTab.Height += 2
             g.FillRectangle(br, currTab) 'set the background color of tabpage
-            br = New SolidBrush(Color.FromArgb(CType(CType(102, Byte), Integer), CType(CType(0, Byte), Integer), CType(CType(0, Byte), Integer)))
+            br = New SolidBrush(peregrineColorChoices.title2)
             g.DrawString(s, TabControl1.Font, br, r, sf)
         End If
     End Sub
