@@ -586,7 +586,7 @@ Public Class PeregrineFtdiFunctions
 
         Dim response As String
         Dim i As Integer
-        Dim numberOfAttempts = 100
+        Dim sleepDuration = 100
 
         ' When set, every close is skipped, including the ones at the start of both OpenFTDI
         ' overloads and after the probe in verifyUSBConnectivity.
@@ -603,7 +603,7 @@ Public Class PeregrineFtdiFunctions
             Return response
         End If
 
-        ' 51 attempts, each failure sleeping numberOfAttempts (100) ms, so about 5 s before giving
+        ' 51 attempts, each failure sleeping sleepDuration (100) ms, so about 5 s before giving
         ' up. Exceptions retry at once without a sleep.
         For i = 0 To (50)
             Try
@@ -617,7 +617,7 @@ Public Class PeregrineFtdiFunctions
                     Return response
                 End If
                 System.Windows.Forms.Application.DoEvents()
-                Sleep(numberOfAttempts)
+                Sleep(sleepDuration)
             Catch ex As Exception
 
             End Try
