@@ -66,14 +66,12 @@ Public Class Form1
 
         'This sub will write RF switch configuration data to the USB board
         Dim portActive As Integer
-        Dim bit1 As Integer, bit2 As Integer, bit3 As Integer, bit4 As Integer
         Dim outBuffer1() As Byte = Nothing
         Dim outBufferLength1 As Integer
         Dim vector1VarName As String
         Dim outBuffer2() As Byte = Nothing
         Dim outBufferLength2 As Integer = 0
         Dim vector2VarName As String
-        Dim jdx As Integer
         outBufferLength1 = 0
 
 
@@ -322,13 +320,9 @@ Public Class Form1
         textLabelPoint = New PointF(X_LOC_COMMON, Y_LOC_COMMON)
         g.DrawString("RFC", f, Brushes.Black, textLabelPoint)
 
-        Dim SwBrush As SolidBrush
-        Dim SnBrush As SolidBrush
         ' Requires textPointDict and switchPointDict to hold every key from 1 to NUM_RF_PORTS.
         ' radioButtonsList holds 16 buttons, so at most 16 ports can be drawn.
         For i As Integer = 1 To NUM_RF_PORTS
-            SnBrush = New SolidBrush(Color.Black)
-            SwBrush = New SolidBrush(Color.White)
             'This will depend on function rotate image
             g.DrawString(switchLabel & i.ToString, f, Brushes.Black, textPointDict(i))
             ' VB "/" gives a Double, so Ceiling rounds odd counts up. For 5 ports, ports 1 to 3
@@ -359,7 +353,7 @@ Public Class Form1
         '
         Dim switchImageBM As Bitmap
         Dim textLabelPoint As PointF
-        Dim rGrPb As Graphics, g As Graphics
+        Dim g As Graphics
         Dim f As Font
 
 
@@ -387,11 +381,7 @@ Public Class Form1
         textLabelPoint = New PointF(X_LOC_COMMON, Y_LOC_COMMON)
         g.DrawString("RFC", f, Brushes.Black, textLabelPoint)
 
-        Dim SwBrush As SolidBrush
-        Dim SnBrush As SolidBrush
         For i As Integer = 1 To NUM_RF_PORTS
-            SnBrush = New SolidBrush(Color.Black)
-            SwBrush = New SolidBrush(Color.White)
             'This will depend on function rotate image
             g.DrawString(switchLabel & i.ToString, f, Brushes.Black, textPointDict(i))
             If i <= Math.Ceiling(NUM_RF_PORTS / 2) Then
@@ -430,8 +420,6 @@ Public Class Form1
                 MessageBox.Show("Vector File does not contain the vector translation for RF Port " & i.ToString, "Unable to complete graphic generation")
                 dev2State = 0
             End If
-            SnBrush = New SolidBrush(Color.Black)
-            SwBrush = New SolidBrush(Color.White)
             'This will depend on function rotate image
             g.DrawString(switchLabel & i.ToString, f, Brushes.Black, textPointDict(i))
             If i <= Math.Ceiling(NUM_RF_PORTS / 2) Then
@@ -464,8 +452,6 @@ Public Class Form1
 
         Dim patternLength As Integer
         Dim val1 As Integer, val2 As Integer, val3 As Integer, val4 As Integer
-        Dim pinName As String
-        Dim pinList() As String
         Try
             ' An empty pattern gives -1 here, and the access below throws into the Catch.
             patternLength = pattern.Length - 1
@@ -803,7 +789,6 @@ Public Class Form1
                     ToolStripStatusLabel1.Text = "USB Interface Board #101-0653 connected."
                     ToolStripStatusLabel1.ForeColor = peregrineColorChoices.title2
                     If FTDI_BOARDS_CONNECTED_COUNT < 2 Then
-                        Dim tp As Integer = TabControl1.TabPages.IndexOf(TabBackToBackDevices)
                         If TabControl1.TabPages.IndexOf(TabBackToBackDevices) >= 0 Then
                             TabControl1.TabPages.Remove(TabBackToBackDevices)
                         End If
@@ -814,7 +799,6 @@ Public Class Form1
                 Else
                     ToolStripStatusLabel1.Text = "QTY " & FTDI_BOARDS_CONNECTED_COUNT.ToString & " USB Interface Boards #101-0653 connected."
                     If FTDI_BOARDS_CONNECTED_COUNT > 1 Then
-                        Dim tp As Integer = TabControl1.TabPages.IndexOf(TabBackToBackDevices)
                         Try
                             ' The two-device tab is offered only for logic-state-capable parts,
                             ' because device 2 is driven in the opposite logic state.
@@ -986,21 +970,12 @@ Public Class Form1
 
         Dim strFilename As String
         Dim XferFile As String
-        Dim dimDist As Double
-        Dim scaleFactor As Double
 
         Dim YBaseLoc As Integer
         Dim YOffset As Integer
         Dim YdistBetPorts As Integer
-        Dim XSwitchLoc1 As Integer
-        Dim XSwitchLoc2 As Integer
-        Dim portNumber As Integer
         Dim rowNo As Integer
-        Dim yLoc As Integer
-        Dim xTextLoc1 As Integer
-        Dim xTextLoc2 As Integer
         Dim keyStr As Integer
-        Dim images As Dictionary(Of Integer, String).KeyCollection
         Dim ifilename As String
         Dim fi As FileInfo
 
@@ -1128,7 +1103,6 @@ Public Class Form1
                     rowNo += 1
                 Next
             End If
-            dimDist = 10
 
             ' PartChange is cleared before the default port is picked, so checking that button can
             ' write through the handler.
@@ -1246,7 +1220,7 @@ Public Class Form1
         Dim WordPos As Integer
         Dim WordLen As Integer
         Dim LexItem As String
-        Dim yDist As Integer, yOffset As Integer, yLocation As Integer, rbYylocation As Integer
+        Dim rbYylocation As Integer
 
         Dim UsageMode As Integer = 17 ' the dist. between controls on the screen
         ' Any parse failure jumps to the empty Catch. Settings not yet parsed keep their values
@@ -1345,7 +1319,6 @@ Public Class Form1
                 ' The panel is laid out for 16 ports, so fewer ports shift the buttons down, two
                 ' per row at 17 px each. For 8 ports, CInt(8/4)*17 = 34. CInt rounds halves to
                 ' even, so 6 ports gives CInt(2.5) = 2.
-                yLocation = CInt((16 - NUM_RF_PORTS) / 4) * UsageMode
                 rbYylocation = CInt((16 - NUM_RF_PORTS) / 4) * UsageMode
             Else
                 ' With no ISO or logic state control in the top row, the buttons move down one
@@ -1526,9 +1499,9 @@ Public Class Form1
     ''' <summary>
     ''' Blocks the calling thread for the given number of milliseconds.
     ''' </summary>
-    Public Shared Function Sleep(ByVal lngMilliseconds As Integer) As Integer
+    Public Shared Sub Sleep(ByVal lngMilliseconds As Integer)
         Threading.Thread.Sleep(lngMilliseconds)
-    End Function
+    End Sub
 
     ''' <summary>
     ''' Suspend stops the poll before closing the boards so the poll cannot reopen them. Resume

@@ -526,7 +526,6 @@ Friend Class PartVectorContainer
         REM Get string of 1's and 0's
         Dim clmnString As String = Mid(HorizontalPattern, clmnStartIndx + 1, clmnEndIndx - clmnStartIndx - 1)
         Dim clmnKey As String
-        Dim lhs As Byte
         Dim dig As Integer
 
 
@@ -538,7 +537,6 @@ Friend Class PartVectorContainer
             If (Mid(clmnString, dig, 1) = "1") Then
                 clmnKey = "COL" & (dig - 1).ToString
                 If (PIN_ORDER.ContainsKey(clmnKey)) Then
-                    lhs = PIN_ORDER(clmnKey)
                     GetOutBuffer = GetOutBuffer Or PIN_ORDER(clmnKey)
                 End If
             End If

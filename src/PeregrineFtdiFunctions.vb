@@ -156,7 +156,6 @@ Public Class PeregrineFtdiFunctions
     Public Function getNumberConnectedDevices() As Integer
 
         Dim numDevices As Integer = 0
-        Dim dataString As String = ""
 
         Try
 
