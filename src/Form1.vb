@@ -973,7 +973,7 @@ Public Class Form1
 
         Dim YBaseLoc As Integer
         Dim YOffset As Integer
-        Dim YdistBetPorts As Integer
+        Dim YSwitchBaseLoc As Integer
         Dim rowNo As Integer
         Dim keyStr As Integer
         Dim ifilename As String
@@ -1048,31 +1048,31 @@ Public Class Form1
             ' 45, 80, 115, 150 and the text y values are 55, 90, 125, 160.
             If (NUM_RF_PORTS <= 2) Then
                 YBaseLoc = 160
-                YdistBetPorts = 150
+                YSwitchBaseLoc = 150
                 YOffset = 0
             ElseIf (NUM_RF_PORTS <= 4) Then
                 YBaseLoc = 75
-                YdistBetPorts = 65
+                YSwitchBaseLoc = 65
                 YOffset = 85
             ElseIf (NUM_RF_PORTS <= 6) Then
                 YBaseLoc = 60
-                YdistBetPorts = 50
+                YSwitchBaseLoc = 50
                 YOffset = 50
             ElseIf (NUM_RF_PORTS <= 8) Then
                 YBaseLoc = 55
-                YdistBetPorts = 45
+                YSwitchBaseLoc = 45
                 YOffset = 35
             ElseIf (NUM_RF_PORTS <= 10) Then
                 YBaseLoc = 40
-                YdistBetPorts = 30
+                YSwitchBaseLoc = 30
                 YOffset = 30
             ElseIf (NUM_RF_PORTS <= 12) Then
                 YBaseLoc = 35
-                YdistBetPorts = 25
+                YSwitchBaseLoc = 25
                 YOffset = 25
             Else
                 YBaseLoc = 42
-                YdistBetPorts = 32
+                YSwitchBaseLoc = 32
                 YOffset = 35
             End If
 
@@ -1080,7 +1080,7 @@ Public Class Form1
 
             ' One row per pair of ports. For 5 ports, i = 1, 3, 5 gives 3 rows.
             For i As Integer = 1 To NUM_RF_PORTS Step 2
-                imageSwitchYDict.Add(rowNo, YdistBetPorts + (rowNo - 1) * YOffset)
+                imageSwitchYDict.Add(rowNo, YSwitchBaseLoc + (rowNo - 1) * YOffset)
                 imageTextYDict.Add(rowNo, YBaseLoc + (rowNo - 1) * YOffset)
                 rowNo += 1
             Next
@@ -1220,9 +1220,9 @@ Public Class Form1
         Dim WordPos As Integer
         Dim WordLen As Integer
         Dim LexItem As String
-        Dim rbYylocation As Integer
+        Dim rbYLocation As Integer
 
-        Dim UsageMode As Integer = 17 ' the dist. between controls on the screen
+        Dim controlSpacing As Integer = 17 ' the dist. between controls on the screen
         ' Any parse failure jumps to the empty Catch. Settings not yet parsed keep their values
         ' from the previous part.
         Try
@@ -1319,11 +1319,11 @@ Public Class Form1
                 ' The panel is laid out for 16 ports, so fewer ports shift the buttons down, two
                 ' per row at 17 px each. For 8 ports, CInt(8/4)*17 = 34. CInt rounds halves to
                 ' even, so 6 ports gives CInt(2.5) = 2.
-                rbYylocation = CInt((16 - NUM_RF_PORTS) / 4) * UsageMode
+                rbYLocation = CInt((16 - NUM_RF_PORTS) / 4) * controlSpacing
             Else
                 ' With no ISO or logic state control in the top row, the buttons move down one
                 ' extra row. For 8 ports this gives 3*17 = 51.
-                rbYylocation = CInt((16 - NUM_RF_PORTS) / 4 + 1) * UsageMode
+                rbYLocation = CInt((16 - NUM_RF_PORTS) / 4 + 1) * controlSpacing
             End If
             ' Set logic control and isolation capability
             If Not ISOLATION_STATE_CAPABLE Then
@@ -1331,7 +1331,7 @@ Public Class Form1
                 rbIsolation.Visible = False
                 rbTx1.Checked = True
             Else
-                rbIsolation.Location = New Point(rbIsolation.Location.X, rbYylocation)
+                rbIsolation.Location = New Point(rbIsolation.Location.X, rbYLocation)
                 rbIsolation.Visible = True
                 rbIsolation.Checked = True
             End If
@@ -1341,13 +1341,13 @@ Public Class Form1
                 cbLogicState.Visible = False
                 cbLogicState.Checked = False
             Else
-                cbLogicState.Location = New Point(cbLogicState.Location.X, rbYylocation)
+                cbLogicState.Location = New Point(cbLogicState.Location.X, rbYLocation)
                 cbLogicState.Visible = True
                 cbLogicState.Checked = False
             End If
 
             If ISOLATION_STATE_CAPABLE Or LOGIC_STATE_CAPABLE Then
-                rbYylocation = rbYylocation + UsageMode
+                rbYLocation = rbYLocation + controlSpacing
             End If
 
             ' enable the RF radio buttons based on the number of reported ports
@@ -1355,10 +1355,10 @@ Public Class Form1
                 If i < NUM_RF_PORTS Then
                     radioButtonsList(i).Visible = True
                     radioButtonsList(i).Text = switchLabel & (i + 1).ToString
-                    radioButtonsList(i).Location = New Point(radioButtonsList(i).Location.X, rbYylocation)
+                    radioButtonsList(i).Location = New Point(radioButtonsList(i).Location.X, rbYLocation)
                     ' Odd i is the second button of a pair, so the row advances only after each
                     ' pair.
-                    If (i And 1) = 1 Then rbYylocation = rbYylocation + UsageMode
+                    If (i And 1) = 1 Then rbYLocation = rbYLocation + controlSpacing
                 Else
                     radioButtonsList(i).Visible = False
                 End If
