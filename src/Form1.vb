@@ -1495,7 +1495,7 @@ Public Class Form1
 
 #End Region
 
-#Region "TailerTab"
+#Region "Sleep and Power State"
     ''' <summary>
     ''' Blocks the calling thread for the given number of milliseconds.
     ''' </summary>
